@@ -1,0 +1,224 @@
+Imports System.Windows.Forms.MessageBox
+Imports Google.GData.Client
+Imports Google.GData.Extensions
+Imports System.Net
+Imports System.Text
+Imports Google.GData.Calendar
+Imports System.IO
+
+Module Module1
+    Public AppTitle As String = "GoogleCalenar CSV Sync"
+
+    Public CSVPathName As String
+
+    Public IniPathName As String = FileIO.SpecialDirectories.CurrentUserApplicationData & "\GCSync.ini"
+    Public Sub ReadIni()
+        Dim ff As Integer
+        Dim Line As String
+        Dim words() As String
+        Dim buff As String
+        Dim ET, EV As Exception
+
+        ff = FreeFile()
+
+        Try
+            FileOpen(ff, IniPathName, OpenMode.Input)
+            While Not EOF(ff)
+                Line = LineInput(ff)
+                words = Split(Line, ":")
+                ' Lines without a colon are skipped.
+                If (UBound(words) > 0) Then
+                    ' Takes everything after the first colon so that values containing colons are
+                    ' kept whole. For example, "CSVPATH:C:\out.csv" gives "C:\out.csv", where
+                    ' words(1) alone would be "C".
+                    buff = Line.Substring(words(0).Length + 1, Line.Length - words(0).Length - 1)
+                    Select Case UCase(words(0))
+                        Case "CSVPATH"
+                            CSVPathName = buff
+                        Case "GOOGLEID"
+                            GID = buff
+                        Case "PWD"
+                            GPWD = buff
+                        Case "PROXY"
+                            ' This only ever sets the flag, and the comparison ignores case. A
+                            ' missing or other value leaves the earlier value, which is False by
+                            ' default.
+                            If UCase(buff) = "TRUE" Then
+                                isProxy = True
+                            End If
+                        Case "PROXYURI"
+                            ProxyUri = buff
+                        Case "PROXYPORT"
+                            ProxyPort = buff
+                        Case "PROXYAUTH"
+                            If UCase(buff) = "TRUE" Then
+                                isProxyAuth = True
+                            End If
+                        Case "PROXYID"
+                            ProxyAuthId = buff
+                        Case "PROXYPWD"
+                            ProxyAuthPwd = buff
+                    End Select
+                End If
+
+            End While
+            FileClose(ff)
+        Catch ET
+            Try
+                WriteIni()
+            Catch EV
+                MessageBox.Show(EV.Message, AppTitle)
+            End Try
+        End Try
+    End Sub
+
+    Public Sub WriteIni()
+        Dim ff As Integer
+        Dim buff As String
+        ff = FreeFile()
+        ' Output mode truncates the file, so every key is rewritten each time. Keys must match the
+        ' Case labels in ReadIni.
+        FileOpen(ff, IniPathName, OpenMode.Output, , OpenShare.Shared)
+        buff = "CSVPATH:" & CSVPathName
+        PrintLine(ff, buff)
+
+        buff = "GOOGLEID:" & GID
+        PrintLine(ff, buff)
+
+        buff = "PWD:" & GPWD
+        PrintLine(ff, buff)
+
+        buff = "PROXY:" & isProxy.ToString
+        PrintLine(ff, buff)
+
+        buff = "PROXYURI:" & ProxyUri
+        PrintLine(ff, buff)
+
+        buff = "PROXYPORT:" & ProxyPort
+        PrintLine(ff, buff)
+
+        buff = "PROXYAUTH:" & isProxyAuth.ToString
+        PrintLine(ff, buff)
+
+        buff = "PROXYID:" & ProxyAuthId
+        PrintLine(ff, buff)
+
+        buff = "PROXYPWD:" & ProxyAuthPwd
+        PrintLine(ff, buff)
+
+        FileClose(ff)
+
+    End Sub
+
+    Public GID, GPWD, ProxyUri, ProxyPort, ProxyAuthId, ProxyAuthPwd As String
+
+    Public isProxy As Boolean = False
+    Public isProxyAuth As Boolean = False
+    Public Sub ReadGoogle2Csv(ByVal ID As String, ByVal PWD As String, ByVal ReadStartDate As String, ByVal ReadEndDate As String, ByVal MaxCount As Integer, ByVal CSVOUTPATH As String)
+        Dim service As CalendarService = New CalendarService("GoogleCalemdarUpdate")
+        service.setUserCredentials(ID, PWD)
+        Dim feed As EventFeed
+        Dim EL As IEnumerable(Of EventEntry)
+        Dim ET As EventEntry
+        Dim i As Integer
+        Dim buff, datebuf As String
+
+        If isProxy = True Then
+            Dim fact As GDataRequestFactory = DirectCast(service.RequestFactory, GDataRequestFactory)
+            Dim WProx As New WebProxy("http://" & ProxyUri & ":" & ProxyPort & "/", True)
+            If isProxyAuth = True Then
+                WProx.Credentials = New NetworkCredential(ProxyAuthId, ProxyAuthPwd)
+            Else
+                WProx.Credentials = CredentialCache.DefaultCredentials
+                WProx.UseDefaultCredentials = True
+
+            End If
+            fact.Proxy = WProx
+        End If
+
+        ' Str puts a leading space before a positive number (" 100"), which Trim removes. Slashes
+        ' in a yyyy/MM/dd date become hyphens. The range covers whole days, from 00:00:00 to
+        ' 23:59:59 UTC.
+        datebuf = "https://www.google.com/calendar/feeds/default/private/full?max-results=" & Trim(Str(MaxCount)) & "&start-min=" & Replace(ReadStartDate, "/", "-") & "T00:00:00-00:00&start-max=" & Replace(ReadEndDate, "/", "-") & "T23:59:59-00:00"
+        Dim myUriQuery As EventQuery = New EventQuery(datebuf)
+        feed = service.Query(myUriQuery)
+
+        EL = feed.Entries.Cast(Of EventEntry)
+        i = 0
+        buff = ""
+        Dim sw As StreamWriter
+
+        'CSV書き込み
+        sw = New StreamWriter(CSVOUTPATH, False, System.Text.Encoding.GetEncoding("utf-8"))
+
+        ' Each row has 16 fields: title, start date, start time, end date, end time, two empty
+        ' fields, description, location and seven empty trailing fields. First throws for an event
+        ' without times or locations, which ends the export.
+        For Each ET In EL
+            i += 1
+            buff = ET.Title.Text
+            ' Right("0" & h, 2) pads to two digits, so 9 becomes "09". Seconds are always written
+            ' as 00.
+            buff = buff & "," & ET.Times.First.StartTime.Date & "," & Right("0" & ET.Times.First.StartTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.StartTime.Minute.ToString, 2) & ":00"
+            buff = buff & "," & ET.Times.First.EndTime.Date & "," & Right("0" & ET.Times.First.EndTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.EndTime.Minute.ToString, 2) & ":00"
+            buff = buff & "," & "," & "," & ET.Content.Content
+            buff = buff & "," & ET.Locations.First.ValueString
+            buff = buff & "," & "," & "," & "," & "," & "," & ","
+
+            sw.WriteLine(buff)
+        Next
+
+        sw.Close()
+
+        buff = i & "件のGoogleCalendarをCSVに出力しました。" & vbCrLf
+        buff = buff & "=>" & CSVOUTPATH
+        MessageBox.Show(buff, AppTitle)
+
+    End Sub
+
+    Public Sub DeleteGoogleCalendarsAll(ByVal ID As String, ByVal PWD As String, ByVal DeleteStartDate As String, ByVal DeleteEndDate As String)
+
+
+        Dim service As CalendarService = New CalendarService("GoogleCalemdarUpdate")
+        service.setUserCredentials(ID, PWD)
+        Dim feed As EventFeed
+        Dim EL As IEnumerable(Of EventEntry)
+        Dim ET As EventEntry
+        Dim i, maxcnt As Integer
+        Dim buff, deletewindoe As String
+        Dim datebuf As String
+
+        ' Only entries returned by this single query are deleted, so the page size is set high
+        ' enough to fetch all matches at once.
+        maxcnt = 100000
+        datebuf = "https://www.google.com/calendar/feeds/default/private/full?max-results=" & Trim(Str(maxcnt)) & "&start-min=" & Replace(DeleteStartDate, "/", "-") & "T00:00:00-00:00&start-max=" & Replace(DeleteEndDate, "/", "-") & "T23:59:59-00:00"
+        Dim myUriQuery As EventQuery = New EventQuery(datebuf)
+        feed = service.Query(myUriQuery)
+
+        EL = feed.Entries.Cast(Of EventEntry)
+        i = 0
+        buff = ""
+
+        For Each ET In EL
+            i += 1
+            buff = ""
+            buff = buff & ET.Times.First.StartTime.Date & "," & Right("0" & ET.Times.First.StartTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.StartTime.Minute.ToString, 2)
+            buff = buff & "," & ET.Times.First.EndTime.Date & "," & Right("0" & ET.Times.First.EndTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.EndTime.Minute.ToString, 2)
+            buff = buff & "," & ET.Title.Text
+            buff = buff & "," & ET.Locations.First.ValueString
+            buff = buff & "," & ET.Content.Content
+
+            ' Entries are deleted one at a time. If a call throws, entries already removed stay
+            ' deleted and no summary is shown.
+            ET.Delete()
+
+        Next
+
+        deletewindoe = DeleteStartDate & "から" & DeleteEndDate & "までの予定を削除しました。" & vbCrLf
+        deletewindoe = deletewindoe & "削除件数:" & i & vbCrLf & vbCrLf
+        deletewindoe = deletewindoe & "GoogleCalendarへの反映は多少時間差があります。" & vbCrLf
+        deletewindoe = deletewindoe & "少ししてからご確認ください。"
+        MessageBox.Show(deletewindoe, AppTitle)
+
+    End Sub
+End Module
