@@ -111,6 +111,8 @@ Public Class frmMain
         Application.DoEvents()
         ' Must run after both reads, because it merges lstGoogle and lstCSV.
         CheckAction()
+        ' DeleteGoogleCalendars removes the lines it deletes, so the summary takes the count here.
+        Dim DeleteCount As Integer = lstDelete.Items.Count
 
         ' Deleting and exporting both take their rows from lstDelete, which CheckAction has just
         ' filled.
@@ -138,10 +140,10 @@ Public Class frmMain
         MSG = MSG & "■確認したCSVファイル内の数:" & lstCSV.Items.Count & "件" & vbNewLine
         MSG = MSG & "　(CSVの読込エラー数:" & lstError.Items.Count & "件)" & vbNewLine
         MSG = MSG & "-----処理結果-----" & vbNewLine
-        MSG = MSG & "○同一のイベント:" & lvMerge.Items.Count - lstAdd.Items.Count - lstDelete.Items.Count & "件" & vbNewLine
+        MSG = MSG & "○同一のイベント:" & lvMerge.Items.Count - lstAdd.Items.Count - DeleteCount & "件" & vbNewLine
         MSG = MSG & "○GoogleCalendarに追加した数:" & lstAdd.Items.Count & "件" & vbNewLine
         If rdoGoogleDel.Checked = True Then
-            MSG = MSG & "○GoogleCalendarから削除した数:" & lstDelete.Items.Count & "件" & vbNewLine
+            MSG = MSG & "○GoogleCalendarから削除した数:" & DeleteCount & "件" & vbNewLine
         Else
             MSG = MSG & "○GoogleCalendarから削除した数:" & "0件" & vbNewLine
             MSG = MSG & "○CSVファイルに出力した数:" & lstDelete.Items.Count & "件" & vbNewLine & vbNewLine
