@@ -5,6 +5,7 @@ Imports System.Net
 Imports System.Text
 Imports Google.GData.Calendar
 Imports System.IO
+Imports System.Security.Cryptography
 
 Module Module1
     Public AppTitle As String = "GoogleCalenar CSV Sync"
@@ -38,7 +39,7 @@ Module Module1
                         Case "GOOGLEID"
                             GID = buff
                         Case "PWD"
-                            GPWD = buff
+                            GPWD = UnprotectIni(buff)
                         Case "PROXY"
                             ' This only ever sets the flag, and the comparison ignores case. A
                             ' missing or other value leaves the earlier value, which is False by
@@ -57,7 +58,7 @@ Module Module1
                         Case "PROXYID"
                             ProxyAuthId = buff
                         Case "PROXYPWD"
-                            ProxyAuthPwd = buff
+                            ProxyAuthPwd = UnprotectIni(buff)
                     End Select
                 End If
 
@@ -77,7 +78,7 @@ Module Module1
         Dim buff As String
         ff = FreeFile()
         ' Output mode truncates the file, so every key is rewritten each time. Keys must match the
-        ' Case labels in ReadIni.
+        ' Case labels in ReadIni. The two passwords are written encrypted for the current user.
         FileOpen(ff, IniPathName, OpenMode.Output, , OpenShare.Shared)
         buff = "CSVPATH:" & CSVPathName
         PrintLine(ff, buff)
@@ -85,7 +86,7 @@ Module Module1
         buff = "GOOGLEID:" & GID
         PrintLine(ff, buff)
 
-        buff = "PWD:" & GPWD
+        buff = "PWD:" & ProtectIni(GPWD)
         PrintLine(ff, buff)
 
         buff = "PROXY:" & isProxy.ToString
@@ -103,12 +104,34 @@ Module Module1
         buff = "PROXYID:" & ProxyAuthId
         PrintLine(ff, buff)
 
-        buff = "PROXYPWD:" & ProxyAuthPwd
+        buff = "PROXYPWD:" & ProtectIni(ProxyAuthPwd)
         PrintLine(ff, buff)
 
         FileClose(ff)
 
     End Sub
+
+    ''' <summary>Encrypts a password for the current Windows user (DPAPI), as Base64 text for the ini file.</summary>
+    Private Function ProtectIni(ByVal Text As String) As String
+        Return Convert.ToBase64String(ProtectedData.Protect(Encoding.UTF8.GetBytes(If(Text, "")), Nothing, DataProtectionScope.CurrentUser))
+    End Function
+
+    ''' <summary>Decrypts what ProtectIni wrote. A value that does not decrypt comes from a file written before the passwords were encrypted, and is taken as it stands.</summary>
+    Private Function UnprotectIni(ByVal Text As String) As String
+        Try
+            Return Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(Text), Nothing, DataProtectionScope.CurrentUser))
+        Catch ex As Exception
+            Return Text
+        End Try
+    End Function
+
+    ''' <summary>Puts a CSV field holding a comma, a double quote or a line break in double quotes, doubling its quotes.</summary>
+    Public Function CsvField(ByVal Field As String) As String
+        If Field Is Nothing OrElse Field.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then
+            Return Field
+        End If
+        Return """" & Replace(Field, """", """""") & """"
+    End Function
 
     Public GID, GPWD, ProxyUri, ProxyPort, ProxyAuthId, ProxyAuthPwd As String
 
@@ -146,29 +169,33 @@ Module Module1
         EL = feed.Entries.Cast(Of EventEntry)
         i = 0
         buff = ""
-        Dim sw As StreamWriter
 
         'CSV書き込み
-        sw = New StreamWriter(CSVOUTPATH, False, System.Text.Encoding.GetEncoding("utf-8"))
+        Using sw As New StreamWriter(CSVOUTPATH, False, System.Text.Encoding.GetEncoding("utf-8"))
 
-        ' Each row has 16 fields: title, start date, start time, end date, end time, two empty
-        ' fields, description, location and seven empty trailing fields. First throws for an event
-        ' without times or locations, which ends the export.
-        For Each ET In EL
-            i += 1
-            buff = ET.Title.Text
-            ' Right("0" & h, 2) pads to two digits, so 9 becomes "09". Seconds are always written
-            ' as 00.
-            buff = buff & "," & ET.Times.First.StartTime.Date & "," & Right("0" & ET.Times.First.StartTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.StartTime.Minute.ToString, 2) & ":00"
-            buff = buff & "," & ET.Times.First.EndTime.Date & "," & Right("0" & ET.Times.First.EndTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.EndTime.Minute.ToString, 2) & ":00"
-            buff = buff & "," & "," & "," & ET.Content.Content
-            buff = buff & "," & ET.Locations.First.ValueString
-            buff = buff & "," & "," & "," & "," & "," & "," & ","
+            ' Each row has 16 fields: title, start date, start time, end date, end time, two empty
+            ' fields, description, location and seven empty trailing fields. An event without times,
+            ' as a recurring one is, gets empty date and time fields, and one without a location an
+            ' empty location. Title, description and location are quoted where they need it.
+            For Each ET In EL
+                i += 1
+                buff = CsvField(ET.Title.Text)
+                ' Right("0" & h, 2) pads to two digits, so 9 becomes "09". Seconds are always written
+                ' as 00.
+                If ET.Times.Count > 0 Then
+                    buff = buff & "," & ET.Times.First.StartTime.Date & "," & Right("0" & ET.Times.First.StartTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.StartTime.Minute.ToString, 2) & ":00"
+                    buff = buff & "," & ET.Times.First.EndTime.Date & "," & Right("0" & ET.Times.First.EndTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.EndTime.Minute.ToString, 2) & ":00"
+                Else
+                    buff = buff & "," & "," & "," & ","
+                End If
+                buff = buff & "," & "," & "," & CsvField(ET.Content.Content)
+                buff = buff & "," & CsvField(ET.Locations.FirstOrDefault?.ValueString)
+                buff = buff & "," & "," & "," & "," & "," & "," & ","
 
-            sw.WriteLine(buff)
-        Next
+                sw.WriteLine(buff)
+            Next
 
-        sw.Close()
+        End Using
 
         buff = i & "件のGoogleCalendarをCSVに出力しました。" & vbCrLf
         buff = buff & "=>" & CSVOUTPATH
@@ -202,10 +229,14 @@ Module Module1
         For Each ET In EL
             i += 1
             buff = ""
-            buff = buff & ET.Times.First.StartTime.Date & "," & Right("0" & ET.Times.First.StartTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.StartTime.Minute.ToString, 2)
-            buff = buff & "," & ET.Times.First.EndTime.Date & "," & Right("0" & ET.Times.First.EndTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.EndTime.Minute.ToString, 2)
+            ' A recurring event has no times of its own, and an event may have no location. Both
+            ' are deleted like the rest.
+            If ET.Times.Count > 0 Then
+                buff = buff & ET.Times.First.StartTime.Date & "," & Right("0" & ET.Times.First.StartTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.StartTime.Minute.ToString, 2)
+                buff = buff & "," & ET.Times.First.EndTime.Date & "," & Right("0" & ET.Times.First.EndTime.Hour.ToString, 2) & ":" & Right("0" & ET.Times.First.EndTime.Minute.ToString, 2)
+            End If
             buff = buff & "," & ET.Title.Text
-            buff = buff & "," & ET.Locations.First.ValueString
+            buff = buff & "," & ET.Locations.FirstOrDefault?.ValueString
             buff = buff & "," & ET.Content.Content
 
             ' Entries are deleted one at a time. If a call throws, entries already removed stay

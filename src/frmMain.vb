@@ -217,7 +217,7 @@ Public Class frmMain
             dtStartTime = Date.Parse(arAdd(0) & " " & arAdd(1) & ":00")
             dtEndTime = Date.Parse(arAdd(2) & " " & arAdd(3) & ":00")
             stTITLE = arAdd(4)
-            ' After the swap in CheckAction, field 5 is the location and field 6 is the content.
+            ' In the key, field 5 is the location and field 6 is the content.
             stLocation = arAdd(5)
             stContent = arAdd(6)
 
@@ -280,15 +280,16 @@ Public Class frmMain
         memSum = 0
 
         Dim stW As String = ""
-        ' An entry with no When or no Where makes First() throw, and then no later entries are
-        ' deleted.
+        ' An entry with no When, as a recurring event is, was left out of lstGoogle by ReadGoogle
+        ' and is passed over here too. No Where gives an empty location.
         For Each entry As EventEntry In Eob
             memSum += 1
+            If entry.Times.Count = 0 Then Continue For
 
             stW = ""
-            ' Builds the same text as the Google key from CheckAction, in the order date, time,
-            ' date, time, title, location, content. An entry is deleted only when this text equals
-            ' a lstDelete line character for character.
+            ' Builds the same text as the Google key from ReadGoogle and CheckAction, in the order
+            ' date, time, date, time, title, location, content. An entry is deleted only when this
+            ' text equals a lstDelete line character for character.
             stW = stW & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().StartTime.Date, String) & ","
             stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().StartTime.Hour, String), 2) & ":"
             stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().StartTime.Minute, String), 2)
@@ -296,7 +297,7 @@ Public Class frmMain
             stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Hour, String), 2) & ":"
             stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Minute, String), 2)
             stW = stW & "," & CType(entry.Title.Text, String)
-            stW = stW & "," & CType(entry.Locations.Cast(Of Where)().First().ValueString, String)
+            stW = stW & "," & CType(entry.Locations.Cast(Of Where)().FirstOrDefault()?.ValueString, String)
             stW = stW & "," & CType(entry.Content.Content, String)
 
             'CSVファイルに存在しないデータの場合、削除(エントリデータ、削除データから)
@@ -355,8 +356,11 @@ Public Class frmMain
         ' entries.
         lstGoogle.Items.Clear()
 
+        ' An entry with no When, as a recurring event is, has no times to compare with the CSV and
+        ' is left out. No Where gives an empty location.
         For Each entry As EventEntry In Eob
             EvtompentCount = EvtompentCount + 1
+            If entry.Times.Count = 0 Then Continue For
 
             stW = ""
             ' The date is turned into text and the hour and minute are padded to two digits, as in
@@ -368,11 +372,11 @@ Public Class frmMain
             stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Hour, String), 2) & ":"
             stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Minute, String), 2)
             stW = stW & "," & CType(entry.Title.Text, String)
-            ' Content comes before location here. CheckAction swaps the two when it builds the
-            ' key.
-            stW = stW & "," & CType(entry.Content.Content, String)
+            ' Location comes before content, as in the key CheckAction compares, so that the
+            ' sorted list is in the key's order.
+            stW = stW & "," & CType(entry.Locations.Cast(Of Where)().FirstOrDefault()?.ValueString, String)
 
-            stW = stW & "," & CType(entry.Locations.Cast(Of Where)().First().ValueString, String)
+            stW = stW & "," & CType(entry.Content.Content, String)
 
             lstGoogle.Items.Add(stW)
         Next
@@ -393,71 +397,74 @@ Public Class frmMain
         Dim FnError As Boolean
         Dim nFile As Integer
 
-        Dim st As New System.IO.StreamReader(CSVPathName, _
-                                             System.Text.Encoding.GetEncoding("utf-8"))
+        Using st As New System.IO.StreamReader(CSVPathName, _
+                                               System.Text.Encoding.GetEncoding("utf-8"))
 
-        FnError = False
-        stFILE = Dir(CSVPathName)
-        ' Folder of the CSV with its trailing separator. "C:\data\s.csv" minus Dir's "s.csv" gives
-        ' "C:\data\". If the file is not found, Dir returns "" and the whole path is kept.
-        StringFoldaer = CSVPathName.Substring(0, CSVPathName.Length - stFILE.Length)
-        stErrFile = StringFoldaer & "GCSyncCSVError.txt"
+            FnError = False
+            stFILE = Dir(CSVPathName)
+            ' Folder of the CSV with its trailing separator. "C:\data\s.csv" minus Dir's "s.csv" gives
+            ' "C:\data\". If the file is not found, Dir returns "" and the whole path is kept.
+            StringFoldaer = CSVPathName.Substring(0, CSVPathName.Length - stFILE.Length)
+            stErrFile = StringFoldaer & "GCSyncCSVError.txt"
 
-        lstCSV.Items.Clear()
-        lstError.Items.Clear()
+            lstCSV.Items.Clear()
+            lstError.Items.Clear()
 
-        Do While (Not (st.EndOfStream))
-            stR = st.ReadLine()
-            EvtompentCount = EvtompentCount + 1
+            Do While (Not (st.EndOfStream))
+                stR = st.ReadLine()
+                EvtompentCount = EvtompentCount + 1
 
-            arLine = Split(stR, ",")
-            ' UBound 16 means 17 fields. Any comma inside a field shifts the count and sends the
-            ' line to lstError.
-            If UBound(arLine) = c Then
-                stR = ""
-                Dim arWork() As String
-                arWork = Split(CStr(arLine(1)), "/")
-                ' Pads month and day to two digits, "2012/3/5" -> "2012/03/05". Without this,
-                ' dates would not compare as text in calendar order and would not match the Google
-                ' side.
-                arLine(1) = arWork(0) & "/" & Microsoft.VisualBasic.Right("00" & arWork(1), 2) & _
-                            "/" & Microsoft.VisualBasic.Right("00" & arWork(2), 2)              '左端に0を追加してから、Rightで右2桁を取る
+                arLine = Split(stR, ",")
+                ' UBound 16 means 17 fields. Any comma inside a field shifts the count and sends the
+                ' line to lstError.
+                If UBound(arLine) = c Then
+                    stR = ""
+                    Dim arWork() As String
+                    arWork = Split(CStr(arLine(1)), "/")
+                    ' Pads month and day to two digits, "2012/3/5" -> "2012/03/05". Without this,
+                    ' dates would not compare as text in calendar order and would not match the Google
+                    ' side.
+                    arLine(1) = arWork(0) & "/" & Microsoft.VisualBasic.Right("00" & arWork(1), 2) & _
+                                "/" & Microsoft.VisualBasic.Right("00" & arWork(2), 2)              '左端に0を追加してから、Rightで右2桁を取る
 
-                stR = stR & arLine(1)
-                ' Keeps "HH:mm" from "HH:mm:ss", as in "09:30:00" -> "09:30". A time shorter than
-                ' 5 characters throws.
-                stR = stR & "," & arLine(2).Substring(0, 5)
+                    stR = stR & arLine(1)
+                    ' Keeps "HH:mm" from "HH:mm:ss", as in "09:30:00" -> "09:30". A time shorter than
+                    ' 5 characters throws.
+                    stR = stR & "," & arLine(2).Substring(0, 5)
 
-                arWork = Split(CStr(arLine(3)), "/")
-                arLine(3) = arWork(0) & "/" & Microsoft.VisualBasic.Right("00" & arWork(1), 2) & _
-                            "/" & Microsoft.VisualBasic.Right("00" & arWork(2), 2)              '左端に0を追加してから、Rightで右2桁を取る
+                    arWork = Split(CStr(arLine(3)), "/")
+                    arLine(3) = arWork(0) & "/" & Microsoft.VisualBasic.Right("00" & arWork(1), 2) & _
+                                "/" & Microsoft.VisualBasic.Right("00" & arWork(2), 2)              '左端に0を追加してから、Rightで右2桁を取る
 
-                stR = stR & "," & arLine(3)
-                stR = stR & "," & arLine(4).Substring(0, 5)
-                stR = stR & "," & arLine(0)
-                stR = stR & "," & arLine(7)
-                stR = stR & "," & arLine(8)
-                ' Field 6 is added to the location in brackets unless it is empty or the same as
-                ' the location. For example, "Room A" with "Tokyo" becomes "Room A[Tokyo]".
-                If arLine(6).Length > 0 AndAlso arLine(6) <> arLine(8) Then
-                    stR = stR & "[" & arLine(6) & "]"
+                    stR = stR & "," & arLine(3)
+                    stR = stR & "," & arLine(4).Substring(0, 5)
+                    stR = stR & "," & arLine(0)
+                    ' The location, field 8, comes before the content, field 7, as in the key
+                    ' CheckAction compares, so that the sorted list is in the key's order.
+                    stR = stR & "," & arLine(8)
+                    ' Field 6 is added to the location in brackets unless it is empty or the same as
+                    ' the location. For example, "Room A" with "Tokyo" becomes "Room A[Tokyo]".
+                    If arLine(6).Length > 0 AndAlso arLine(6) <> arLine(8) Then
+                        stR = stR & "[" & arLine(6) & "]"
+                    End If
+                    stR = stR & "," & arLine(7)
+
+
+                    ' Keeps only events that start on or after the chosen day. Badly formed lines are
+                    ' still logged whatever their date.
+                    If DateDiff(Microsoft.VisualBasic.DateInterval.Day, _
+                                Date.Parse(CStr(StartTime)), Date.Parse(arLine(1))) >= 0 _
+                    Then
+                        lstCSV.Items.Add(stR)
+                    End If
+                Else
+                    stR = "[" & Trim(CStr(EvtompentCount)) & "行]項目数が異なります。→" & stR
+                    lstError.Items.Add(stR)
+                    FnError = True
                 End If
+            Loop
 
-                ' Keeps only events that start on or after the chosen day. Badly formed lines are
-                ' still logged whatever their date.
-                If DateDiff(Microsoft.VisualBasic.DateInterval.Day, _
-                            Date.Parse(CStr(StartTime)), Date.Parse(arLine(1))) >= 0 _
-                Then
-                    lstCSV.Items.Add(stR)
-                End If
-            Else
-                stR = "[" & Trim(CStr(EvtompentCount)) & "行]項目数が異なります。→" & stR
-                lstError.Items.Add(stR)
-                FnError = True
-            End If
-        Loop
-
-        st.Close()
+        End Using
 
 
         '}///////////////////////////////////////////////////////////////////////
@@ -496,16 +503,17 @@ Public Class frmMain
         For i = 0 To lstDelete.Items.Count - 1
             arLine = Split(CStr(lstDelete.Items(i)), ",")
             ' Rows in lstDelete are in key order: title is field 4, location field 5, content
-            ' field 6.
-            stW = arLine(4)                     'Column 1：件名
+            ' field 6. Those three are quoted where they need it.
+            stW = CsvField(arLine(4))           'Column 1：件名
             stW = stW & "," & arLine(0)         'Column 2：開始日付
             stW = stW & "," & arLine(1) & ":00" 'Column 3：開始時刻
             stW = stW & "," & arLine(2)         'Column 4：終了日付
             stW = stW & "," & arLine(3) & ":00" 'Column 5：終了時刻
             stW = stW & "," & ""
             stW = stW & "," & ""
-            stW = stW & "," & arLine(6)         'Column 8：内容
-            stW = stW & "," & arLine(5)         'Column 9：場所
+            stW = stW & "," & CsvField(arLine(6)) 'Column 8：内容
+            stW = stW & "," & CsvField(arLine(5)) 'Column 9：場所
+
             stW = stW & "," & ""
             stW = stW & "," & ""
             stW = stW & "," & ""
@@ -523,8 +531,9 @@ Public Class frmMain
     ''' Merges two sorted lists, lstGoogle and lstCSV (both have Sorted = True), one item at a time,
     ''' the way a merge join works. An equal pair is an event on both sides. A smaller Google key is
     ''' an event only on Google and goes to lstDelete. A smaller CSV key is an event only in the CSV
-    ''' and goes to lstAdd. Any change to the key format must keep both lists in the same order
-    ''' under the "&lt;" comparison used here.
+    ''' and goes to lstAdd. The lists sort their items with String.Compare in the current culture,
+    ''' so the keys are ordered with the same comparison here, and any change to the key format
+    ''' must keep both lists in the key's order.
     ''' </summary>
     Private Sub CheckAction()
         Dim StatusRowCount As Integer
@@ -583,7 +592,7 @@ Public Class frmMain
                     StatusRowCount = StatusRowCount + 1
                     '////////////////////////////////////////////////////////////////////////////////////////////
                 End If
-            ElseIf stGoogle < stCheck Then
+            ElseIf String.Compare(stGoogle, stCheck) < 0 Then
                 ' Only the Google side moves on. The CSV key stays and is compared again against
                 ' the next Google key.
                 G = True
@@ -601,7 +610,7 @@ Public Class frmMain
                 lstDelete.Items.Add(stGoogle)
                 StatusRowCount = StatusRowCount + 1
                 '////////////////////////////////////////////////////////////////////////////////////////////
-            ElseIf stGoogle > stCheck Then
+            ElseIf String.Compare(stGoogle, stCheck) > 0 Then
                 G = False
                 C = True
                 stWork = stCheck
@@ -617,7 +626,8 @@ Public Class frmMain
                 StatusRowCount = StatusRowCount + 1
                 '////////////////////////////////////////////////////////////////////////////////////////////
             Else
-                ' Reached only if the keys are neither equal nor ordered, and it ends the merge.
+                ' Reached only if the keys differ but the culture comparison finds them equal, and
+                ' it ends the merge.
                 Exit Do
             End If
 
@@ -629,11 +639,10 @@ Public Class frmMain
                 Else
                     GEventInfo = lstGoogle.Items(GCnt)
                     arWork = Split(GEventInfo, ",")
-                    ' Swaps fields 5 and 6 so the key reads date, time, date, time, title,
-                    ' location, content. lstGoogle items are stored with content before location.
-                    ' DeleteGoogleCalendars builds its text in this swapped order and has to match
-                    ' it exactly.
-                    stGoogle = CStr(arWork(0)) & "," & CStr(arWork(1)) & "," & CStr(arWork(2)) & "," & CStr(arWork(3)) & "," & CStr(arWork(4)) & "," & CStr(arWork(6)) & "," & CStr(arWork(5))
+                    ' The key reads date, time, date, time, title, location, content, the order
+                    ' lstGoogle items are stored in. DeleteGoogleCalendars builds its text in this
+                    ' order and has to match it exactly.
+                    stGoogle = CStr(arWork(0)) & "," & CStr(arWork(1)) & "," & CStr(arWork(2)) & "," & CStr(arWork(3)) & "," & CStr(arWork(4)) & "," & CStr(arWork(5)) & "," & CStr(arWork(6))
                 End If
                 GCnt = GCnt + 1
             End If
@@ -643,8 +652,7 @@ Public Class frmMain
                     stCheck = "9999/99/99"
                 Else
                     CEventInfo = lstCSV.Items(CCnt)
-                    ' CSV items end in title, content, location, so the same swap of fields 5 and
-                    ' 6 lines them up with the Google key.
+                    ' CSV items end in title, location, content, as the Google key does.
                     arWork = Split(CEventInfo, ",")
                     '++++++++++++++++++++++++++
                     If arWork(4).Length > 0 AndAlso Microsoft.VisualBasic.Asc(arWork(4).Substring(0, 1)) = 63 Then
@@ -654,7 +662,7 @@ Public Class frmMain
                         arWork(4) = arWork(4).Substring(1, arWork(4).Length - 1)
                     End If
                     '++++++++++++++++++++++++++
-                    stCheck = CStr(arWork(0)) & "," & CStr(arWork(1)) & "," & CStr(arWork(2)) & "," & CStr(arWork(3)) & "," & CStr(arWork(4)) & "," & CStr(arWork(6)) & "," & CStr(arWork(5))
+                    stCheck = CStr(arWork(0)) & "," & CStr(arWork(1)) & "," & CStr(arWork(2)) & "," & CStr(arWork(3)) & "," & CStr(arWork(4)) & "," & CStr(arWork(5)) & "," & CStr(arWork(6))
                 End If
                 CCnt = CCnt + 1
             End If
@@ -750,75 +758,75 @@ Public Class frmMain
         stCSVBase = "D:\schedule.csv"
 
         c = 16
-        Dim st As New System.IO.StreamReader(stCSVBase, _
-                                             System.Text.Encoding.GetEncoding("utf-8"))
+        Using st As New System.IO.StreamReader(stCSVBase, _
+                                               System.Text.Encoding.GetEncoding("utf-8"))
 
-        boolError = False
-        stTitle = ""
-        stDscription = ""
-        stContent = ""
+            boolError = False
+            stTitle = ""
+            stDscription = ""
+            stContent = ""
 
-        stFile = Dir(stCSVBase)
-        stPath = stCSVBase.Substring(0, stCSVBase.Length - stFile.Length)
-        stErrOutFile = stPath & "IM_Error.txt"
+            stFile = Dir(stCSVBase)
+            stPath = stCSVBase.Substring(0, stCSVBase.Length - stFile.Length)
+            stErrOutFile = stPath & "IM_Error.txt"
 
-        lstCSV.Items.Clear()
-        lstError.Items.Clear()
+            lstCSV.Items.Clear()
+            lstError.Items.Clear()
 
-        Do While (Not (st.EndOfStream))
-            stL = st.ReadLine()
-            ' i starts at 0 because local Integers default to 0, so line numbers in the error log
-            ' start at 1.
-            i = i + 1
+            Do While (Not (st.EndOfStream))
+                stL = st.ReadLine()
+                ' i starts at 0 because local Integers default to 0, so line numbers in the error log
+                ' start at 1.
+                i = i + 1
 
-            arL = Split(stL, ",")
-            If UBound(arL) = c Then
-                stTitle = arL(0)
-                arDate = Split(CStr(arL(1)), "/")
-                dtStartDate = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(2).Substring(0, 2), Integer), CType(arL(2).Substring(3, 2), Integer), 0)
-                'EndTimeを取得//////////////////////////////////
-                arDate = Split(CStr(arL(3)), "/")
-                ' Despite its name, dtStartTime holds the end of the event. Hour and minute are
-                ' taken from "HH:mm", which needs a two-digit hour.
-                dtStartTime = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(4).Substring(0, 2), Integer), CType(arL(4).Substring(3, 2), Integer), 0)
+                arL = Split(stL, ",")
+                If UBound(arL) = c Then
+                    stTitle = arL(0)
+                    arDate = Split(CStr(arL(1)), "/")
+                    dtStartDate = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(2).Substring(0, 2), Integer), CType(arL(2).Substring(3, 2), Integer), 0)
+                    'EndTimeを取得//////////////////////////////////
+                    arDate = Split(CStr(arL(3)), "/")
+                    ' Despite its name, dtStartTime holds the end of the event. Hour and minute are
+                    ' taken from "HH:mm", which needs a two-digit hour.
+                    dtStartTime = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(4).Substring(0, 2), Integer), CType(arL(4).Substring(3, 2), Integer), 0)
 
-                stDscription = arL(7)
-                stContent = arL(8)
-                If arL(6).Length > 0 AndAlso arL(6) <> arL(8) Then
-                    stL = stL & "[" & arL(6) & "]"
-                    stContent = stContent & "[" & arL(6) & "]"
+                    stDscription = arL(7)
+                    stContent = arL(8)
+                    If arL(6).Length > 0 AndAlso arL(6) <> arL(8) Then
+                        stL = stL & "[" & arL(6) & "]"
+                        stContent = stContent & "[" & arL(6) & "]"
+                    End If
+
+                    Dim entry As New EventEntry()
+                    entry.Title.Text = stTitle
+                    Dim [when] As New Google.GData.Extensions.When(dtStartDate, dtStartTime)
+                    entry.Times.Add([when])
+
+                    Dim where As New Where()
+                    ' Field 8, with any field 6 added, becomes the location, and field 7 the content.
+                    ' This is the same mapping ReadCSV uses.
+                    where.ValueString = stContent
+                    entry.Locations.Add(where)
+
+                    entry.Content.Content = stDscription
+
+
+                    ' To send the entry to the server, make an HTTP POST
+                    ' request to Google Calendar's POST url.  The response
+                    ' from the server is a new entry  The entry was saved
+                    ' to the server.
+                    Dim postUri As New Uri("https://www.google.com/calendar/feeds/default/private/full")
+                    Dim insertedEntry As AtomEntry = myService.Insert(postUri, entry)
+
+
+                Else
+                    stC = "[" & Trim(CStr(i)) & "行]項目数が異なります。→" & stL
+                    lstError.Items.Add(stC)
+                    boolError = True
                 End If
+            Loop
 
-                Dim entry As New EventEntry()
-                entry.Title.Text = stTitle
-                Dim [when] As New Google.GData.Extensions.When(dtStartDate, dtStartTime)
-                entry.Times.Add([when])
-
-                Dim where As New Where()
-                ' Field 8, with any field 6 added, becomes the location, and field 7 the content.
-                ' This is the same mapping ReadCSV uses.
-                where.ValueString = stContent
-                entry.Locations.Add(where)
-
-                entry.Content.Content = stDscription
-
-
-                ' To send the entry to the server, make an HTTP POST
-                ' request to Google Calendar's POST url.  The response
-                ' from the server is a new entry  The entry was saved
-                ' to the server.
-                Dim postUri As New Uri("https://www.google.com/calendar/feeds/default/private/full")
-                Dim insertedEntry As AtomEntry = myService.Insert(postUri, entry)
-
-
-            Else
-                stC = "[" & Trim(CStr(i)) & "行]項目数が異なります。→" & stL
-                lstError.Items.Add(stC)
-                boolError = True
-            End If
-        Loop
-
-        st.Close()
+        End Using
 
 
         '}///////////////////////////////////////////////////////////////////////

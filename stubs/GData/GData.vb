@@ -104,7 +104,8 @@ Namespace Google.GData.Calendar
         ''' <summary>
         ''' The account's events whose start lies between start-min and start-max (each bound only
         ''' where given), in order of start, at most max-results of them. Times are compared as the
-        ''' clock times written, whatever offset the bounds carry.
+        ''' clock times written, whatever offset the bounds carry. An event without times, as a
+        ''' recurring one is, comes first in every answer.
         ''' </summary>
         Public Function Query(ByVal feedQuery As EventQuery) As EventFeed
             Dim startMin = DateTime.MinValue
@@ -126,8 +127,8 @@ Namespace Google.GData.Calendar
 
             Dim feed As New EventFeed
             feed.Entries.AddRange(Load(user).
-                Where(Function(e) e.Times(0).StartTime >= startMin AndAlso e.Times(0).StartTime <= startMax).
-                OrderBy(Function(e) e.Times(0).StartTime).
+                Where(Function(e) e.Times.Count = 0 OrElse (e.Times(0).StartTime >= startMin AndAlso e.Times(0).StartTime <= startMax)).
+                OrderBy(Function(e) If(e.Times.Count = 0, DateTime.MinValue, e.Times(0).StartTime)).
                 Take(maxResults))
             Return feed
         End Function

@@ -1,12 +1,16 @@
 Public Class DialogTests
 
-    ''' <summary>An account holding one event before 2012/05/05 to 2012/05/25, two inside it and one after it.</summary>
+    ''' <summary>
+    ''' An account holding one event before 2012/05/05 to 2012/05/25, two inside it and one after it,
+    ''' and a recurring event without times, which every query gives.
+    ''' </summary>
     Private Function AccountWithMayEvents() As String
         Ui.ForgetSettings()
         GID = Ui.NewAccount()
         Ui.AddEvent(GID, #5/4/2012 11:00:00 PM#, "前", "", "外")
-        Ui.AddEvent(GID, #5/5/2012 9:00:00 AM#, "初日", "内容", "本社")
-        Ui.AddEvent(GID, #5/25/2012 10:30:00 PM#, "最終日", "", "支社")
+        Ui.AddEvent(GID, #5/5/2012 9:00:00 AM#, "初日", "内容,""引用""", "本社")
+        Ui.AddEvent(GID, #5/25/2012 10:30:00 PM#, "最終日", "", Nothing)
+        Ui.AddEvent(GID, Nothing, "毎週", "", "")
         Ui.AddEvent(GID, #5/26/2012#, "後", "", "外")
         Return GID
     End Function
@@ -24,9 +28,10 @@ Public Class DialogTests
 
         Dim messages = Ui.Answering(AddressOf dialog.btnRun.PerformClick)
 
-        Assert.Equal({"初日,2012/05/05,09:00:00,2012/05/05,10:00:00,,,内容,本社,,,,,,,",
-                      "最終日,2012/05/25,22:30:00,2012/05/25,23:30:00,,,,支社,,,,,,,"}, File.ReadAllLines(output))
-        Assert.Equal({"2件のGoogleCalendarをCSVに出力しました。" & vbCrLf & "=>" & output}, messages)
+        Assert.Equal({"毎週,,,,,,,,,,,,,,,",
+                      "初日,2012/05/05,09:00:00,2012/05/05,10:00:00,,,""内容,""""引用"""""",本社,,,,,,,",
+                      "最終日,2012/05/25,22:30:00,2012/05/25,23:30:00,,,,,,,,,,,"}, File.ReadAllLines(output))
+        Assert.Equal({"3件のGoogleCalendarをCSVに出力しました。" & vbCrLf & "=>" & output}, messages)
         dialog.Close()
     End Sub
 
@@ -41,7 +46,7 @@ Public Class DialogTests
         Dim messages = Ui.Answering(AddressOf dialog.btnRun.PerformClick)
 
         Assert.Equal({"2012/05/04 23:00-00:00 前//外", "2012/05/26 00:00-01:00 後//外"}, Ui.Events(account))
-        Assert.Contains("削除件数:2", messages.Single())
+        Assert.Contains("削除件数:3", messages.Single())
         dialog.Close()
     End Sub
 

@@ -16,6 +16,9 @@ Public Class SettingsTests
         first.txtProxyAuthId.Text = "pid"
         first.txtProxyAuthPwd.Text = "ppwd"
         first.Close()
+        Dim ini = File.ReadAllText(IniPathName)
+        Assert.DoesNotContain("himitsu", ini)
+        Assert.DoesNotContain("ppwd", ini)
 
         Ui.ForgetSettings()
         Dim second = Ui.ShowMain()
@@ -25,6 +28,13 @@ Public Class SettingsTests
         Assert.True(second.ckUseProxy.Checked)
         Assert.True(second.ckUseAuthProxy.Checked)
         second.Close()
+
+        ' A file written before the passwords were encrypted holds them as typed.
+        File.WriteAllLines(IniPathName, {"PWD:old", "PROXYPWD:oldp"})
+        Ui.ForgetSettings()
+        Dim third = Ui.ShowMain()
+        Assert.Equal({"old", "oldp"}, {third.txtPWD.Text, third.txtProxyAuthPwd.Text})
+        third.Close()
     End Sub
 
     <Fact>

@@ -22,7 +22,8 @@ Public Class SyncTests
     Private Function GoogleAndCsv() As String
         Dim account = Ui.NewAccount()
         Ui.AddEvent(account, #3/10/2012 10:00:00 AM#, "定例会議", "議題", "会議室")
-        Ui.AddEvent(account, #3/12/2012 9:00:00 AM#, "旧予定", "", "本社")
+        Ui.AddEvent(account, #3/12/2012 9:00:00 AM#, "旧予定", """至急""", Nothing)
+        Ui.AddEvent(account, Nothing, "毎週", "", "")
         Return account
     End Function
 
@@ -37,7 +38,7 @@ Public Class SyncTests
         Dim account = GoogleAndCsv()
         Dim run = Sync(account, True, csv)
 
-        Assert.Equal({"2012/03/10 10:00-11:00 定例会議/議題/会議室",
+        Assert.Equal({"毎週//", "2012/03/10 10:00-11:00 定例会議/議題/会議室",
                       "2012/03/15 08:30-18:00 出張/大阪/新大阪",
                       "2012/03/20 13:00-14:00 研修/新人/研修室"}, Ui.Events(account))
         Dim errorFile = Path.Combine(Ui.Folder, account, "GCSyncCSVError.txt")
@@ -59,10 +60,10 @@ Public Class SyncTests
         Dim account = GoogleAndCsv()
         Dim run = Sync(account, False, csv)
 
-        Assert.Equal(4, Ui.Events(account).Length)
-        Assert.Contains("2012/03/12 09:00-10:00 旧予定//本社", Ui.Events(account))
+        Assert.Equal(5, Ui.Events(account).Length)
+        Assert.Contains("2012/03/12 09:00-10:00 旧予定/""至急""/", Ui.Events(account))
         Dim export = Path.Combine(Ui.Folder, account, "Google2Csv.csv")
-        Assert.Equal({"旧予定,2012/03/12,09:00:00,2012/03/12,10:00:00,,,,本社,,,,,,,"}, File.ReadAllLines(export))
+        Assert.Equal({"旧予定,2012/03/12,09:00:00,2012/03/12,10:00:00,,,""""""至急"""""",,,,,,,,"}, File.ReadAllLines(export))
         Assert.Contains("○同一のイベント:1件" & vbNewLine &
                         "○GoogleCalendarに追加した数:2件" & vbNewLine &
                         "○GoogleCalendarから削除した数:0件" & vbNewLine &
@@ -78,17 +79,25 @@ Public Class SyncTests
         Ui.AddEvent(account, #4/2/2012 10:00:00 AM#, "二重", "", "")
         Ui.AddEvent(account, #4/3/2012 10:00:00 AM#, "会議", "", "")
         Ui.AddEvent(account, #4/4/2012 10:00:00 AM#, "Googleのみ", "", "")
+        Ui.AddEvent(account, #4/6/2012 10:00:00 AM#, "打合せ", "a", "2")
+        Ui.AddEvent(account, #4/6/2012 10:00:00 AM#, "打合せ", "b", "1")
+        Ui.AddEvent(account, #4/7/2012 10:00:00 AM#, "abc", "", "")
+        Ui.AddEvent(account, #4/7/2012 10:00:00 AM#, "Xyz", "", "")
         Dim run = Sync(account, True,
                        Ui.CsvLine("二重", "2012/04/02", "10:00:00", "11:00:00", "", ""),
                        Ui.CsvLine("?会議", "2012/04/03", "10:00:00", "11:00:00", "", ""),
                        Ui.CsvLine("CSVのみ", "2012/04/05", "10:00:00", "11:00:00", "", ""),
-                       Ui.CsvLine("CSVのみ", "2012/04/05", "10:00:00", "11:00:00", "", ""))
+                       Ui.CsvLine("CSVのみ", "2012/04/05", "10:00:00", "11:00:00", "", ""),
+                       Ui.CsvLine("打合せ", "2012/04/06", "10:00:00", "11:00:00", "b", "1"),
+                       Ui.CsvLine("Xyz", "2012/04/07", "10:00:00", "11:00:00", "", ""))
 
         Dim rows = run.Item1.lvMerge.Items.Cast(Of ListViewItem)().
             Select(Function(r) r.SubItems(0).Text & r.SubItems(1).Text & " " & r.SubItems(6).Text & " " & r.SubItems(9).Text)
-        Assert.Equal({"○○ 二重 NONE", "○ 二重 DELETE", "○○ 会議 NONE", "○ Googleのみ DELETE", "○ CSVのみ ADD", "○ CSVのみ ADD"}, rows)
+        Assert.Equal({"○○ 二重 NONE", "○ 二重 DELETE", "○○ 会議 NONE", "○ Googleのみ DELETE", "○ CSVのみ ADD", "○ CSVのみ ADD",
+                      "○○ 打合せ NONE", "○ 打合せ DELETE", "○ abc DELETE", "○○ Xyz NONE"}, rows)
         Assert.Equal({"2012/04/02 10:00-11:00 二重//", "2012/04/03 10:00-11:00 会議//",
-                      "2012/04/05 10:00-11:00 CSVのみ//", "2012/04/05 10:00-11:00 CSVのみ//"}, Ui.Events(account))
+                      "2012/04/05 10:00-11:00 CSVのみ//", "2012/04/05 10:00-11:00 CSVのみ//",
+                      "2012/04/06 10:00-11:00 打合せ/b/1", "2012/04/07 10:00-11:00 Xyz//"}, Ui.Events(account))
         run.Item1.Close()
     End Sub
 
@@ -100,9 +109,9 @@ Public Class SyncTests
                        Ui.CsvLine("補足", "2012/03/06", "09:00:00", "10:00:00", "内容", "会議室A", "東京"),
                        Ui.CsvLine("同じ", "2012/03/07", "09:00:00", "10:00:00", "内容", "会議室B", "会議室B"))
 
-        Assert.Equal({"2012/03/05,09:00,2012/03/05,10:00,一桁,内容,場所",
-                      "2012/03/06,09:00,2012/03/06,10:00,補足,内容,会議室A[東京]",
-                      "2012/03/07,09:00,2012/03/07,10:00,同じ,内容,会議室B"}, run.Item1.lstCSV.Items.Cast(Of String)())
+        Assert.Equal({"2012/03/05,09:00,2012/03/05,10:00,一桁,場所,内容",
+                      "2012/03/06,09:00,2012/03/06,10:00,補足,会議室A[東京],内容",
+                      "2012/03/07,09:00,2012/03/07,10:00,同じ,会議室B,内容"}, run.Item1.lstCSV.Items.Cast(Of String)())
         run.Item1.Close()
     End Sub
 End Class

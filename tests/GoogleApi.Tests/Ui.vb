@@ -69,20 +69,21 @@ Friend Module Ui
         Return service
     End Function
 
-    Public Sub AddEvent(ByVal account As String, ByVal start As Date, ByVal title As String, ByVal content As String, ByVal location As String)
+    ''' <summary>An event of an hour. Without start it has no times, as a recurring event has, and without location no place.</summary>
+    Public Sub AddEvent(ByVal account As String, ByVal start As Date?, ByVal title As String, ByVal content As String, ByVal location As String)
         Dim entry As New EventEntry()
         entry.Title.Text = title
         entry.Content.Content = content
-        entry.Times.Add(New [When](start, start.AddHours(1)))
-        entry.Locations.Add(New Where With {.ValueString = location})
+        If start.HasValue Then entry.Times.Add(New [When](start.Value, start.Value.AddHours(1)))
+        If location IsNot Nothing Then entry.Locations.Add(New Where With {.ValueString = location})
         SignIn(account).Insert(New Uri(FeedUri), entry)
     End Sub
 
     ''' <summary>The account's events, in order of start, as "yyyy/MM/dd HH:mm-HH:mm title/content/location".</summary>
     Public Function Events(ByVal account As String) As String()
         Return SignIn(account).Query(New EventQuery(FeedUri)).Entries.
-            Select(Function(e) e.Times(0).StartTime.ToString("yyyy/MM/dd HH:mm-") & e.Times(0).EndTime.ToString("HH:mm ") &
-                               e.Title.Text & "/" & e.Content.Content & "/" & e.Locations(0).ValueString).ToArray()
+            Select(Function(e) e.Times.Select(Function(w) w.StartTime.ToString("yyyy/MM/dd HH:mm-") & w.EndTime.ToString("HH:mm ")).FirstOrDefault() &
+                               e.Title.Text & "/" & e.Content.Content & "/" & e.Locations.Select(Function(w) w.ValueString).FirstOrDefault()).ToArray()
     End Function
 
     ''' <summary>A CSV line of 17 fields, in the layout of the schedule file.</summary>
