@@ -212,7 +212,7 @@ Module Module1
         Dim EL As IEnumerable(Of EventEntry)
         Dim ET As EventEntry
         Dim i, maxcnt As Integer
-        Dim buff, deletewindoe As String
+        Dim buff, deletewindow As String
         Dim datebuf As String
 
         ' Only entries returned by this single query are deleted, so the page size is set high
@@ -245,11 +245,11 @@ Module Module1
 
         Next
 
-        deletewindoe = DeleteStartDate & "から" & DeleteEndDate & "までの予定を削除しました。" & vbCrLf
-        deletewindoe = deletewindoe & "削除件数:" & i & vbCrLf & vbCrLf
-        deletewindoe = deletewindoe & "GoogleCalendarへの反映は多少時間差があります。" & vbCrLf
-        deletewindoe = deletewindoe & "少ししてからご確認ください。"
-        MessageBox.Show(deletewindoe, AppTitle)
+        deletewindow = DeleteStartDate & "から" & DeleteEndDate & "までの予定を削除しました。" & vbCrLf
+        deletewindow = deletewindow & "削除件数:" & i & vbCrLf & vbCrLf
+        deletewindow = deletewindow & "GoogleCalendarへの反映は多少時間差があります。" & vbCrLf
+        deletewindow = deletewindow & "少ししてからご確認ください。"
+        MessageBox.Show(deletewindow, AppTitle)
 
     End Sub
 End Module

@@ -319,7 +319,7 @@ Public Class frmMain
                            ByVal PWD As String, _
                            ByVal StartDate As String, _
                            ByVal MaxCount As Integer)
-        Dim EvtompentCount As Integer
+        Dim EventCount As Integer
         Dim Eob As IEnumerable(Of EventEntry)
 
 
@@ -348,7 +348,7 @@ Public Class frmMain
         Dim myQuery As New EventQuery(strUrl)
         Dim myFeed As EventFeed = myService.Query(myQuery)
         Eob = myFeed.Entries.Cast(Of EventEntry)()
-        EvtompentCount = 0
+        EventCount = 0
 
         Dim stW As String = ""
 
@@ -359,7 +359,7 @@ Public Class frmMain
         ' An entry with no When, as a recurring event is, has no times to compare with the CSV and
         ' is left out. No Where gives an empty location.
         For Each entry As EventEntry In Eob
-            EvtompentCount = EvtompentCount + 1
+            EventCount = EventCount + 1
             If entry.Times.Count = 0 Then Continue For
 
             stW = ""
@@ -387,12 +387,12 @@ Public Class frmMain
     ''' lstError and are written to GCSyncCSVError.txt next to the CSV.
     ''' </summary>
     Private Sub ReadCSV(ByVal StartTime As Date)
-        Dim EvtompentCount As Integer
+        Dim EventCount As Integer
         Dim stErrFile As String
         Dim stR As String
         Dim c As Integer = 16
         Dim stFILE As String
-        Dim StringFoldaer As String
+        Dim StringFolder As String
         Dim arLine() As String
         Dim FnError As Boolean
         Dim nFile As Integer
@@ -404,15 +404,15 @@ Public Class frmMain
             stFILE = Dir(CSVPathName)
             ' Folder of the CSV with its trailing separator. "C:\data\s.csv" minus Dir's "s.csv" gives
             ' "C:\data\". If the file is not found, Dir returns "" and the whole path is kept.
-            StringFoldaer = CSVPathName.Substring(0, CSVPathName.Length - stFILE.Length)
-            stErrFile = StringFoldaer & "GCSyncCSVError.txt"
+            StringFolder = CSVPathName.Substring(0, CSVPathName.Length - stFILE.Length)
+            stErrFile = StringFolder & "GCSyncCSVError.txt"
 
             lstCSV.Items.Clear()
             lstError.Items.Clear()
 
             Do While (Not (st.EndOfStream))
                 stR = st.ReadLine()
-                EvtompentCount = EvtompentCount + 1
+                EventCount = EventCount + 1
 
                 arLine = Split(stR, ",")
                 ' UBound 16 means 17 fields. Any comma inside a field shifts the count and sends the
@@ -458,7 +458,7 @@ Public Class frmMain
                         lstCSV.Items.Add(stR)
                     End If
                 Else
-                    stR = "[" & Trim(CStr(EvtompentCount)) & "行]項目数が異なります。→" & stR
+                    stR = "[" & Trim(CStr(EventCount)) & "行]項目数が異なります。→" & stR
                     lstError.Items.Add(stR)
                     FnError = True
                 End If
@@ -473,8 +473,8 @@ Public Class frmMain
             nFile = FreeFile()
             ' OpenMode.Output replaces the error file from any earlier run.
             FileOpen(nFile, stErrFile, OpenMode.Output)
-            For EvtompentCount = 0 To lstError.Items.Count - 1
-                PrintLine(nFile, lstError.Items(EvtompentCount))
+            For EventCount = 0 To lstError.Items.Count - 1
+                PrintLine(nFile, lstError.Items(EventCount))
 
             Next
             FileClose(nFile)
@@ -487,7 +487,7 @@ Public Class frmMain
 
     Private Sub WriteCSV()
         Dim stFILE As String
-        Dim StringFoldaer As String
+        Dim StringFolder As String
         Dim arLine() As String
         Dim ST As System.IO.StreamWriter
         Dim stW As String
@@ -495,9 +495,9 @@ Public Class frmMain
 
         '保存するファイルパスを準備///////////////////////////////
         stFILE = Dir(CSVPathName)
-        StringFoldaer = CSVPathName.Substring(0, CSVPathName.Length - stFILE.Length)
+        StringFolder = CSVPathName.Substring(0, CSVPathName.Length - stFILE.Length)
         ' False overwrites any earlier Google2Csv.csv.
-        ST = New System.IO.StreamWriter(StringFoldaer & "Google2Csv.csv", False, System.Text.Encoding.GetEncoding("utf-8"))
+        ST = New System.IO.StreamWriter(StringFolder & "Google2Csv.csv", False, System.Text.Encoding.GetEncoding("utf-8"))
         '///////////////////////////////////////////////////////////////////////////////
 
         For i = 0 To lstDelete.Items.Count - 1
