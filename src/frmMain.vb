@@ -718,9 +718,9 @@ Public Class frmMain
     ''' is no date filter and no duplicate check.
     ''' </summary>
     Private Sub ImFile2Google()
+        Dim dtEndTime As Date
         Dim dtStartTime As Date
-        Dim dtStartDate As Date
-        Dim stDscription As String
+        Dim stContent As String
         Dim stCSVBase As String
         Dim stL As String
         Dim arL() As String
@@ -734,7 +734,7 @@ Public Class frmMain
         Dim boolError As Boolean
         Dim nFile As Integer
         Dim stTitle As String
-        Dim stContent As String
+        Dim stLocation As String
 
         Dim myService As New CalendarService("GoogleCalemdarUpdate")
         myService.setUserCredentials("quanoro.edmx", "YOUR_PASSWORD")
@@ -763,8 +763,8 @@ Public Class frmMain
 
             boolError = False
             stTitle = ""
-            stDscription = ""
             stContent = ""
+            stLocation = ""
 
             stFile = Dir(stCSVBase)
             stPath = stCSVBase.Substring(0, stCSVBase.Length - stFile.Length)
@@ -783,32 +783,31 @@ Public Class frmMain
                 If UBound(arL) = c Then
                     stTitle = arL(0)
                     arDate = Split(CStr(arL(1)), "/")
-                    dtStartDate = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(2).Substring(0, 2), Integer), CType(arL(2).Substring(3, 2), Integer), 0)
+                    dtStartTime = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(2).Substring(0, 2), Integer), CType(arL(2).Substring(3, 2), Integer), 0)
                     'EndTimeを取得//////////////////////////////////
                     arDate = Split(CStr(arL(3)), "/")
-                    ' Despite its name, dtStartTime holds the end of the event. Hour and minute are
-                    ' taken from "HH:mm", which needs a two-digit hour.
-                    dtStartTime = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(4).Substring(0, 2), Integer), CType(arL(4).Substring(3, 2), Integer), 0)
+                    ' Hour and minute are taken from "HH:mm", which needs a two-digit hour.
+                    dtEndTime = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(4).Substring(0, 2), Integer), CType(arL(4).Substring(3, 2), Integer), 0)
 
-                    stDscription = arL(7)
-                    stContent = arL(8)
+                    stContent = arL(7)
+                    stLocation = arL(8)
                     If arL(6).Length > 0 AndAlso arL(6) <> arL(8) Then
                         stL = stL & "[" & arL(6) & "]"
-                        stContent = stContent & "[" & arL(6) & "]"
+                        stLocation = stLocation & "[" & arL(6) & "]"
                     End If
 
                     Dim entry As New EventEntry()
                     entry.Title.Text = stTitle
-                    Dim [when] As New Google.GData.Extensions.When(dtStartDate, dtStartTime)
+                    Dim [when] As New Google.GData.Extensions.When(dtStartTime, dtEndTime)
                     entry.Times.Add([when])
 
                     Dim where As New Where()
                     ' Field 8, with any field 6 added, becomes the location, and field 7 the content.
                     ' This is the same mapping ReadCSV uses.
-                    where.ValueString = stContent
+                    where.ValueString = stLocation
                     entry.Locations.Add(where)
 
-                    entry.Content.Content = stDscription
+                    entry.Content.Content = stContent
 
 
                     ' To send the entry to the server, make an HTTP POST
