@@ -290,15 +290,15 @@ Public Class frmMain
             ' Builds the same text as the Google key from ReadGoogle and CheckAction, in the order
             ' date, time, date, time, title, location, content. An entry is deleted only when this
             ' text equals a lstDelete line character for character.
-            stW = stW & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().StartTime.Date, String) & ","
-            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().StartTime.Hour, String), 2) & ":"
-            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().StartTime.Minute, String), 2)
-            stW = stW & "," & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Date, String) & ","
-            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Hour, String), 2) & ":"
-            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Minute, String), 2)
-            stW = stW & "," & CType(entry.Title.Text, String)
-            stW = stW & "," & CType(entry.Locations.Cast(Of Where)().FirstOrDefault()?.ValueString, String)
-            stW = stW & "," & CType(entry.Content.Content, String)
+            stW = stW & CType(entry.Times.First().StartTime.Date, String) & ","
+            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.First().StartTime.Hour, String), 2) & ":"
+            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.First().StartTime.Minute, String), 2)
+            stW = stW & "," & CType(entry.Times.First().EndTime.Date, String) & ","
+            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.First().EndTime.Hour, String), 2) & ":"
+            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.First().EndTime.Minute, String), 2)
+            stW = stW & "," & entry.Title.Text
+            stW = stW & "," & entry.Locations.FirstOrDefault()?.ValueString
+            stW = stW & "," & entry.Content.Content
 
             'CSVファイルに存在しないデータの場合、削除(エントリデータ、削除データから)
             For i = 0 To lstDelete.Items.Count - 1
@@ -365,18 +365,18 @@ Public Class frmMain
             stW = ""
             ' The date is turned into text and the hour and minute are padded to two digits, as in
             ' 9 -> "09". This way the Google text lines up with the CSV text built in ReadCSV.
-            stW = stW & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().StartTime.Date, String) & ","
-            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().StartTime.Hour, String), 2) & ":"
-            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().StartTime.Minute, String), 2)
-            stW = stW & "," & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Date, String) & ","
-            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Hour, String), 2) & ":"
-            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.Cast(Of Google.GData.Extensions.When)().First().EndTime.Minute, String), 2)
-            stW = stW & "," & CType(entry.Title.Text, String)
+            stW = stW & CType(entry.Times.First().StartTime.Date, String) & ","
+            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.First().StartTime.Hour, String), 2) & ":"
+            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.First().StartTime.Minute, String), 2)
+            stW = stW & "," & CType(entry.Times.First().EndTime.Date, String) & ","
+            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.First().EndTime.Hour, String), 2) & ":"
+            stW = stW & Microsoft.VisualBasic.Right("0" & CType(entry.Times.First().EndTime.Minute, String), 2)
+            stW = stW & "," & entry.Title.Text
             ' Location comes before content, as in the key CheckAction compares, so that the
             ' sorted list is in the key's order.
-            stW = stW & "," & CType(entry.Locations.Cast(Of Where)().FirstOrDefault()?.ValueString, String)
+            stW = stW & "," & entry.Locations.FirstOrDefault()?.ValueString
 
-            stW = stW & "," & CType(entry.Content.Content, String)
+            stW = stW & "," & entry.Content.Content
 
             lstGoogle.Items.Add(stW)
         Next
@@ -420,7 +420,7 @@ Public Class frmMain
                 If UBound(arLine) = c Then
                     stR = ""
                     Dim arWork() As String
-                    arWork = Split(CStr(arLine(1)), "/")
+                    arWork = Split(arLine(1), "/")
                     ' Pads month and day to two digits, "2012/3/5" -> "2012/03/05". Without this,
                     ' dates would not compare as text in calendar order and would not match the Google
                     ' side.
@@ -432,7 +432,7 @@ Public Class frmMain
                     ' 5 characters throws.
                     stR = stR & "," & arLine(2).Substring(0, 5)
 
-                    arWork = Split(CStr(arLine(3)), "/")
+                    arWork = Split(arLine(3), "/")
                     arLine(3) = arWork(0) & "/" & Microsoft.VisualBasic.Right("00" & arWork(1), 2) & _
                                 "/" & Microsoft.VisualBasic.Right("00" & arWork(2), 2)              '左端に0を追加してから、Rightで右2桁を取る
 
@@ -642,7 +642,7 @@ Public Class frmMain
                     ' The key reads date, time, date, time, title, location, content, the order
                     ' lstGoogle items are stored in. DeleteGoogleCalendars builds its text in this
                     ' order and has to match it exactly.
-                    stGoogle = CStr(arWork(0)) & "," & CStr(arWork(1)) & "," & CStr(arWork(2)) & "," & CStr(arWork(3)) & "," & CStr(arWork(4)) & "," & CStr(arWork(5)) & "," & CStr(arWork(6))
+                    stGoogle = arWork(0) & "," & arWork(1) & "," & arWork(2) & "," & arWork(3) & "," & arWork(4) & "," & arWork(5) & "," & arWork(6)
                 End If
                 GCnt = GCnt + 1
             End If
@@ -662,7 +662,7 @@ Public Class frmMain
                         arWork(4) = arWork(4).Substring(1, arWork(4).Length - 1)
                     End If
                     '++++++++++++++++++++++++++
-                    stCheck = CStr(arWork(0)) & "," & CStr(arWork(1)) & "," & CStr(arWork(2)) & "," & CStr(arWork(3)) & "," & CStr(arWork(4)) & "," & CStr(arWork(5)) & "," & CStr(arWork(6))
+                    stCheck = arWork(0) & "," & arWork(1) & "," & arWork(2) & "," & arWork(3) & "," & arWork(4) & "," & arWork(5) & "," & arWork(6)
                 End If
                 CCnt = CCnt + 1
             End If
@@ -782,10 +782,10 @@ Public Class frmMain
                 arL = Split(stL, ",")
                 If UBound(arL) = c Then
                     stTitle = arL(0)
-                    arDate = Split(CStr(arL(1)), "/")
+                    arDate = Split(arL(1), "/")
                     dtStartTime = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(2).Substring(0, 2), Integer), CType(arL(2).Substring(3, 2), Integer), 0)
                     'EndTimeを取得//////////////////////////////////
-                    arDate = Split(CStr(arL(3)), "/")
+                    arDate = Split(arL(3), "/")
                     ' Hour and minute are taken from "HH:mm", which needs a two-digit hour.
                     dtEndTime = New Date(CType(arDate(0), Integer), CType(arDate(1), Integer), CType(arDate(2), Integer), CType(arL(4).Substring(0, 2), Integer), CType(arL(4).Substring(3, 2), Integer), 0)
 
