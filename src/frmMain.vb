@@ -513,7 +513,6 @@ Public Class frmMain
             stW = stW & "," & ""
             stW = stW & "," & CsvField(arLine(6)) 'Column 8：内容
             stW = stW & "," & CsvField(arLine(5)) 'Column 9：場所
-
             stW = stW & "," & ""
             stW = stW & "," & ""
             stW = stW & "," & ""
